@@ -11,12 +11,11 @@ Public Class Form1Tests
         Environment.SetEnvironmentVariable("LOCKCD_CD_STATE", StateFile)
     End Sub
 
-    Private Function ShowForm(ByVal CdDrive As String) As LockCD.Form1
+    Private Sub ShowForm(ByVal CdDrive As String)
         Environment.SetEnvironmentVariable("LOCKCD_CD_DRIVE", CdDrive)
         Form = Global.LockCD.My.MyProject.Forms.Form1
         Form.Show()
-        Return Form
-    End Function
+    End Sub
 
     Private Function DriveState() As String
         Return If(IO.File.Exists(StateFile), IO.File.ReadAllText(StateFile), Nothing)
