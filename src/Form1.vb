@@ -5,7 +5,7 @@ Friend Class Form1
 
     Const GENERIC_READ As Integer = &H80000000
     Const GENERIC_WRITE As Integer = &H40000000
-    Const IOCTL_STORAGE_EJECT_MEDIA As Integer = &H2D4804
+    Const IOCTL_STORAGE_MEDIA_REMOVAL As Integer = &H2D4804
 
     Private Declare Function CreateFile Lib "kernel32" Alias "CreateFileA" (ByVal lpFileName As String, ByVal dwDesiredAccess As Integer, ByVal dwShareMode As Integer, ByRef lpSecurityAttributes As Integer, ByVal dwCreationDisposition As Integer, ByVal dwFlagsAndAttributes As Integer, ByVal hTemplateFile As Integer) As Integer
     Private Declare Function DeviceIoControl Lib "kernel32" (ByVal hDevice As Integer, ByVal dwIoControlCode As Integer, ByRef lpInBuffer As Byte, ByVal nInBufferSize As Integer, ByRef lpOutBuffer As Byte, ByVal nOutBufferSize As Integer, ByRef lpBytesReturned As Integer, ByRef lpOverlapped As Integer) As Integer
@@ -38,7 +38,7 @@ Friend Class Form1
                     bytDeviceIoCtrlInputBuffer = bLock
 
                     DeviceIoControl(lngFileHandle, _
-                                    IOCTL_STORAGE_EJECT_MEDIA, _
+                                    IOCTL_STORAGE_MEDIA_REMOVAL, _
                                     bytDeviceIoCtrlInputBuffer, _
                                     Len(bytDeviceIoCtrlInputBuffer), _
                                     0, _
